@@ -16,6 +16,8 @@ Public Class VPNProfile
     Private _ConnectionEntryName As String
     Private _Description As String
     Private _Host As String
+    Private _Authentication As New Authentication
+    Private _Transport As New Transport
 
 
 #End Region
@@ -56,9 +58,23 @@ Public Class VPNProfile
     ''' Each new profile creates its own Authentication and Transport. Two profiles share an
     ''' instance only if the same one is assigned to both.
     ''' </summary>
-    Public Property Authentication As Authentication = New Authentication
+    Public Property Authentication As Authentication
+        Get
+            Return _Authentication
+        End Get
+        Set(value As Authentication)
+            _Authentication = Value
+        End Set
+    End Property
 
-    Public Property Transport As Transport = New Transport
+    Public Property Transport As Transport
+        Get
+            Return _Transport
+        End Get
+        Set(value As Transport)
+            _Transport = Value
+        End Set
+    End Property
 
 #End Region
 
