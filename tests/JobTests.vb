@@ -45,12 +45,12 @@ Public Class JobTests
 
     <Fact>
     Public Sub TransportStartsWithItsStatedDefaults()
-        Dim transport = New VPNProfile().Transport
-        Assert.True(transport.EnableTransportTunneling)
-        Assert.Equal(Transport.TunnelingType.UDP, transport.IPSecOver)
-        Assert.Equal(10000, transport.TCPPort)
-        Assert.False(transport.AllowLocalLANAccess)
-        Assert.Equal(90, transport.PeerResponseTime)
+        Dim settings = New VPNProfile().Transport
+        Assert.True(settings.EnableTransportTunneling)
+        Assert.Equal(Transport.TunnelingType.UDP, settings.IPSecOver)
+        Assert.Equal(10000, settings.TCPPort)
+        Assert.False(settings.AllowLocalLANAccess)
+        Assert.Equal(90, settings.PeerResponseTime)
     End Sub
 
     <Theory>
@@ -58,8 +58,8 @@ Public Class JobTests
     <InlineData(Transport.TunnelingType.UDP, "IPSec/UDP")>
     <InlineData(7, "IPSec/UDP")>
     Public Sub TunnelingTypeNameFollowsIPSecOver(over As Transport.TunnelingType, expected As String)
-        Dim transport As New Transport With {.IPSecOver = over}
-        Assert.Equal(expected, transport.TunnelingTypeName)
+        Dim settings As New Transport With {.IPSecOver = over}
+        Assert.Equal(expected, settings.TunnelingTypeName)
     End Sub
 
     <Fact>
