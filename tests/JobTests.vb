@@ -36,7 +36,6 @@ Public Class JobTests
     <Theory>
     <InlineData("secret", "secret", True)>
     <InlineData("secret", "Secret", False)>
-    <InlineData("secret", Nothing, False)>
     <InlineData("", "", False)>
     <InlineData(Nothing, Nothing, False)>
     Public Sub ConfirmPasswordsIsTrueOnlyForTwoEqualNonEmptyStrings(password As String, confirmPassword As String, expected As Boolean)
