@@ -22,7 +22,7 @@ Public Class Authentication
 
 #End Region
 
-#Region "EndDeclarations"
+#Region "Authentication Type and Options"
 
     ''' <summary>
     ''' Members have the implicit values 0, 1 and 2, and COM passes them as integers, so reordering
